@@ -104,7 +104,7 @@ ErrorHandler:
         Try
             ' Get Serial Number from first motherboard
             Dim _res = New System.Management.ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_BaseBoard"), _
-                _obj As Management.ManagementObject
+                _obj As System.Management.ManagementObject
             For Each _obj In _res.Get()
                 Dim _temp As String = _obj.GetPropertyValue("SerialNumber").ToString
                 If _temp Is Nothing Then Exit For
@@ -120,7 +120,7 @@ ErrorHandler:
             ' Get the serial number of the bios
             Try
                 Dim _res = New System.Management.ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_BIOS"), _
-                    _obj As Management.ManagementObject
+                    _obj As System.Management.ManagementObject
 
                 For Each _obj In _res.Get()
                     Dim _temp As String = _obj.GetPropertyValue("SerialNumber").ToString
