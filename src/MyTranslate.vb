@@ -92,12 +92,12 @@ Module MyTranslate
 
     Public Function GetFileNameFromPath(sPath As String) As String
         'extract filename
-        GetFileNameFromPath = Right(sPath, Len(sPath) - InStrRev(sPath, "\"))
+        GetFileNameFromPath = Right(sPath, Len(sPath) - Max(InStrRev(sPath, "\"), InStrRev(sPath, "/")))
     End Function
 
     Public Function GetPathFromPath(sPath As String) As String
         'extract path
-        GetPathFromPath = Left(sPath, InStrRev(sPath, "\"))
+        GetPathFromPath = Left(sPath, Max(InStrRev(sPath, "\"), InStrRev(sPath, "/")))
     End Function
 
     Public Function Get2007Complement(sPath As String) As String

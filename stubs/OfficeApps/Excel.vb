@@ -22,20 +22,13 @@ Namespace Excel
     End Class
 
     Public Class Workbooks
-        Inherits List(Of Workbook)
+        Inherits OneBasedList(Of Workbook)
 
         Public Overloads Function Add() As Workbook
             Dim book As New Workbook()
             MyBase.Add(book)
             Return book
         End Function
-
-        ''' <summary>Workbooks are numbered from 1, as in Excel.</summary>
-        Default Public Overloads ReadOnly Property Item(ByVal index As Integer) As Workbook
-            Get
-                Return MyBase.Item(index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Workbook
@@ -47,19 +40,13 @@ Namespace Excel
     End Class
 
     Public Class Sheets
-        Inherits List(Of Worksheet)
+        Inherits OneBasedList(Of Worksheet)
 
         Public Overloads Function Add() As Worksheet
             Dim sheet As New Worksheet()
             MyBase.Add(sheet)
             Return sheet
         End Function
-
-        Default Public Overloads ReadOnly Property Item(ByVal index As Integer) As Worksheet
-            Get
-                Return MyBase.Item(index - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Worksheet

@@ -1,0 +1,71 @@
+Public Class PowerPointTests
+    Private ReadOnly Translated As String() = {"Bon matin", "Le rouge maison", "", "Le grand chat", "titre", "prix", "livre", "petit", "bonjour monde", "blanc chien"}
+
+    <Fact>
+    Public Sub TranslatesEveryKindOfShape()
+        Dim folder = NewFolder()
+        Started()
+        Assert.Empty(Translate(Pptx(folder)))
+        Assert.Equal(Translated, Texts(Path.Combine(folder, "fr_slides.pptx")))
+        Assert.Contains({"The red house", "Le rouge maison"}, Grid())
+        Assert.Contains({"book", "livre"}, Grid())
+        Assert.Equal(9, Grid().Count)
+        Assert.Equal({"slides.pptx OK"}, Log())
+        Assert.Equal(Drawing.Color.Green.ToArgb(), Light().ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub ImproveWritesTheEditedTranslation()
+        Dim folder = NewFolder()
+        Dim main = Started()
+        Translate(Pptx(folder))
+        main.DataGridView1.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "hello world").Cells(1).Value = "salut monde"
+        Assert.Empty(MessagesOf(Sub() ClickOn(main.Button6)))
+        Dim texts = Samples.Texts(Path.Combine(folder, "fr_slides.pptx"))
+        Assert.Contains("salut monde", texts)
+        Assert.Contains("Le rouge maison", texts)
+        Assert.DoesNotContain("bonjour monde", texts)
+    End Sub
+
+    <Fact>
+    Public Sub OpenButtonsOpenTheSourceAndItsTranslation()
+        Dim source = Pptx(NewFolder())
+        Dim main = Started()
+        main.TextBox1.Text = source
+        Assert.Empty(MessagesOf(Sub() ClickOn(main.Button5)))
+        Assert.Single(MessagesOf(Sub() ClickOn(main.Button3)))
+        Translate(source)
+        Assert.Empty(MessagesOf(Sub() ClickOn(main.Button3)))
+        main.TextBox1.Text = "a.pp"
+        Assert.StartsWith("No File to open !!", MessagesOf(Sub() ClickOn(main.Button3)).Single())
+        Assert.StartsWith("No File to open !!", MessagesOf(Sub() ClickOn(main.Button5)).Single())
+    End Sub
+
+    <Fact>
+    Public Sub RefusesSameLanguagesMissingFileAndBinaryPresentation()
+        Dim folder = NewFolder()
+        Started()
+        Assert.StartsWith("Select different languages", Translate(Pptx(folder), "fr", "fr").Single())
+        Assert.False(File.Exists(Path.Combine(folder, "fr_slides.pptx")))
+        Assert.Empty(Log())
+        Dim missing = Path.Combine(folder, "missing.pptx")
+        Assert.StartsWith("File '" & missing & "' Not Found", Translate(missing).Single())
+        Assert.Equal({"missing.pptx KO"}, Log())
+        Dim binary = Path.Combine(folder, "old.ppt")
+        File.WriteAllBytes(binary, {208, 207, 17, 224, 161, 177, 26, 225})
+        Assert.Single(Translate(binary))
+        Assert.Equal({"old.ppt KO"}, Log())
+        Assert.Equal(Drawing.Color.Red.ToArgb(), Light().ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub CancelDuringARunStopsIt()
+        Dim folder = NewFolder()
+        Dim main = Started()
+        AddHandler main.StatusLabel.TextChanged, Sub() If main.StatusLabel.Text.StartsWith("Step 1") Then ClickOn(main.Button2)
+        Assert.Empty(Translate(Pptx(folder)))
+        Assert.Equal("Canceled...", main.StatusLabel.Text)
+        Assert.False(File.Exists(Path.Combine(folder, "fr_slides.pptx")))
+        Assert.Empty(Log())
+    End Sub
+End Class
