@@ -25,6 +25,15 @@ Friend Module Samples
                        "ppt/_rels/presentation.xml.rels", Relations("slides/slide1.xml"), "ppt/slides/slide1.xml", slide)
     End Function
 
+    ''' <summary>Two paragraphs: "Good morning " and a bold "world", then one plain run.</summary>
+    Friend Function Docx(ByVal folder As String, Optional ByVal name As String = "letter.docx") As String
+        Return Package(Path.Combine(folder, name), "word/document.xml",
+                       <w:document xmlns:w="http://schemas.openxmlformats.org/wordprocessingml/2006/main"><w:body>
+                           <w:p><w:r><w:t xml:space="preserve">Good morning </w:t></w:r><w:r><w:rPr><w:b/></w:rPr><w:t>world</w:t></w:r></w:p>
+                           <w:p><w:r><w:t>The red house and the big cat</w:t></w:r></w:p>
+                       </w:body></w:document>)
+    End Function
+
     Private Function Relations(ByVal target As String) As XElement
         Return <Relationships xmlns="http://schemas.openxmlformats.org/package/2006/relationships">
                    <Relationship Id="rId1" Type="http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument" Target=<%= target %>/>
