@@ -3,7 +3,7 @@ Module TranslateDir
     Sub myTranslateDir(ByVal DirToTranslate As String)
         'Translate the files (*.doc and *.ppt) located in DirToTranslate
         '-------------------------------------------------------------------------------------------
-        Dim Sourcedir As System.IO.DirectoryInfo = New IO.DirectoryInfo(DirToTranslate)
+        Dim Sourcedir As System.IO.DirectoryInfo = New IO.DirectoryInfo(Replace(DirToTranslate, "\", "/"))
         Dim filesDir() As System.IO.FileInfo
         Dim file As System.IO.FileInfo
         Dim FileToTranslate As String
@@ -13,9 +13,9 @@ Module TranslateDir
         Dim fileExtension As String
 
         Dim entries() As String
-        ' A three-character extension pattern in GetFiles also matches longer extensions, so .docx
-        ' and .pptx files are included.
-        entries = Split("*.doc;*.ppt", ";")
+        ' The trailing "*" includes .docx and .pptx files, which Windows matches with "*.doc" and
+        ' "*.ppt" but Mono does not.
+        entries = Split("*.doc*;*.ppt*", ";")
 
         FileToTranslate = InitForm.ListBoxTo.SelectedItem & "_"
         'Search file count
