@@ -335,6 +335,7 @@ open_err:
       ' Searches only the Translated Text column, and the comparison is case-sensitive. An empty
       ' search string matches the first row.
       If InStr(DataGridView1.Item(1, n).Value, TextBoxFrom.Text) > 0 Then
+        DataGridView1.ClearSelection()
         DataGridView1.Rows.Item(n).Cells(1).Selected = True
         GSearch = n
         Exit Sub
@@ -352,6 +353,7 @@ open_err:
     ' nothing matches at all it shows "Not Found".
     For n = GSearch + 1 To DataGridView1.Rows.Count - 1
       If InStr(DataGridView1.Item(1, n).Value, TextBoxFrom.Text) > 0 Then
+        DataGridView1.ClearSelection()
         DataGridView1.Rows.Item(n).Cells(1).Selected = True
         GSearch = n
         Exit Sub
