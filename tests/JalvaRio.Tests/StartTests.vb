@@ -17,10 +17,11 @@ Public Class StartTests
     <Fact>
     Public Sub WrongKeyIsRefusedAndNothingIsStored()
         Dim main = Started()
+        main.GInteractiveMode = True
         Forms.License.LicenceNumber.Text = "12345"
         Forms.KeyForm.Key.Text = "wrong"
         Forms.KeyForm.Show()
-        ClickOn(Forms.KeyForm.Submit)
+        Assert.StartsWith("Invalid Key", MessagesOf(Sub() ClickOn(Forms.KeyForm.Submit)).Single())
         Assert.Null(Microsoft.Win32.Registry.GetValue(Store, "License", Nothing))
         Assert.Null(Microsoft.Win32.Registry.GetValue(Store, "Key", Nothing))
         Assert.False(main.Enabled)
