@@ -130,10 +130,12 @@ Namespace Excel
         ''' cell on, with the rows and cells of the HTML table whose id is WebTables.
         ''' </summary>
         Public Sub Refresh(Optional ByVal BackgroundQuery As Boolean = True)
-            Dim client As New WebClient()
-            client.Encoding = Text.Encoding.UTF8
-            client.Headers(HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
-            Dim page = client.UploadString(Regex.Replace(Connection, "^URL;", ""), "POST", PostText)
+            Dim page As String
+            Using client As New WebClient()
+                client.Encoding = Text.Encoding.UTF8
+                client.Headers(HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+                page = client.UploadString(Regex.Replace(Connection, "^URL;", ""), "POST", PostText)
+            End Using
             Dim table = Regex.Match(page, "<table[^>]*\bid=""" & Regex.Escape(WebTables) & """[^>]*>(.*?)</table>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
             If Not table.Success Then Throw New InvalidOperationException("No table '" & WebTables & "' in the page")
             Dim r = Destination.Row
