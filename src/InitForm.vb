@@ -20,10 +20,11 @@ Public Class InitForm
   Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) _
    Handles Me.FormClosing
     ' Keeps going if either Office application was never started or has already quit, so the
-    ' second quit is still tried and the form still closes.
+    ' second quit is still tried and the form still closes. PowerPoint runs as one instance, shared
+    ' with the user's own presentations, so it is quit only when none is open.
     On Error Resume Next
     word.pptxmlApp.quit()
-    ppt.pptApp.quit()
+    If ppt.pptApp.Presentations.Count = 0 Then ppt.pptApp.quit()
   End Sub
 
   ' Initialisation de la forme

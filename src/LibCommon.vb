@@ -289,7 +289,9 @@ ErrorHandler:
         Dim oApp = CreateObject("Powerpoint.Application")
         Dim ofcversion As Integer = 0
         ofcversion = CInt(Val(oApp.Version.ToString))
-        oApp.Quit()
+        ' PowerPoint runs as one instance, so this may be the user's own session: it is quit only
+        ' when no presentation is open in it.
+        If oApp.Presentations.Count = 0 Then oApp.Quit()
         oApp = Nothing
         Return ofcversion
 

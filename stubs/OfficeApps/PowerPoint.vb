@@ -11,7 +11,14 @@ Namespace PowerPoint
         Public Property Visible As Object
         Public Property WindowState As Integer
         Public ReadOnly Property ActiveWindow As New DocumentWindow()
-        Public ReadOnly Property Presentations As New Presentations()
+        ''' <summary>PowerPoint runs as one instance: every Application shares the presentations open in it.</summary>
+        Private Shared ReadOnly Running As New Presentations()
+
+        Public ReadOnly Property Presentations As Presentations
+            Get
+                Return Running
+            End Get
+        End Property
 
         ''' <summary>The presentation opened last and not closed yet.</summary>
         Public ReadOnly Property ActivePresentation As Presentation

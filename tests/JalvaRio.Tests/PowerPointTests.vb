@@ -36,6 +36,11 @@ Public Class PowerPointTests
         Assert.Single(MessagesOf(Sub() ClickOn(main.Button3)))
         Translate(source)
         Assert.Empty(MessagesOf(Sub() ClickOn(main.Button3)))
+        Dim opened = CreateObject("Powerpoint.Application").ActivePresentation
+        Assert.NotNull(opened)
+        ' The user closes the window (raised as for a locked window too).
+        GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {New FormClosingEventArgs(CloseReason.UserClosing, False)})
+        Assert.Same(opened, CreateObject("Powerpoint.Application").ActivePresentation)
         main.TextBox1.Text = "a.pp"
         Assert.StartsWith("No File to open !!", MessagesOf(Sub() ClickOn(main.Button3)).Single())
         Assert.StartsWith("No File to open !!", MessagesOf(Sub() ClickOn(main.Button5)).Single())

@@ -3,7 +3,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartFillsTheLanguagesAndStaysLockedWithoutLicence()
+        Dim open = CreateObject("Powerpoint.Application").Presentations
+        Dim usersOwn = open.Open(Pptx(NewFolder()))
         Dim main = Started()
+        Assert.True(open.Contains(usersOwn))
+        usersOwn.Close()
         Assert.Equal({"en", "fr", "de", "es", "it"}, main.ListBoxFrom.Items.Cast(Of String)())
         Assert.Equal({"en", "fr", "de", "es", "it"}, main.ListBoxTo.Items.Cast(Of String)())
         Assert.Equal({"English", "French", "German", "Spanish", "Italian"}, main.LangagesToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
