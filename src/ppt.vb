@@ -205,8 +205,8 @@ Module ppt
                                 tmpsdt(1) = Second
                                 q = tmpsdt
                                 ' The first paragraph handled, which is the last one of the shape,
-                                ' or an empty grid, appends at the end.
-                                If r = 0 Or t = nb_paragraphs Then
+                                ' appends at the end.
+                                If t = nb_paragraphs Then
                                     InitForm.DataGridView1.Rows.Add(q)
                                     ' Empty pairs are still added, only hidden, so in improve mode
                                     ' grid row i still matches slot i of Tab.
@@ -214,9 +214,9 @@ Module ppt
                                         InitForm.DataGridView1.Rows(InitForm.DataGridView1.Rows.Count - 1).Visible = False
                                     End If
                                 Else 'TB originaux utilisés pour comparaison
-                                    ' When the grid already held r rows, each earlier paragraph is
-                                    ' inserted at row r, ahead of the later ones added before it,
-                                    ' so the rows read in paragraph order.
+                                    ' The grid held r rows before this shape, so each earlier paragraph
+                                    ' is inserted at row r, ahead of the later ones added before it,
+                                    ' and the rows read in paragraph order.
                                     InitForm.DataGridView1.Rows.Insert(r, q)
                                     If Second = "" And First = "" Then
                                         InitForm.DataGridView1.Rows(r).Visible = False

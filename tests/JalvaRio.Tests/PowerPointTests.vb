@@ -15,6 +15,17 @@ Public Class PowerPointTests
     End Sub
 
     <Fact>
+    Public Sub ParagraphsOfTheFirstShapeKeepTheirOrderInTheGridAndOnImprove()
+        Dim folder = NewFolder()
+        Dim main = Started()
+        Translate(OneSlide(Path.Combine(folder, "first.pptx"), TextBox("The red house", "The big cat")))
+        Assert.Equal({({"The red house", "Le rouge maison"}), ({"The big cat", "Le grand chat"})}, Grid())
+        main.DataGridView1.Item(1, 1).Value = "Le petit chat"
+        Assert.Empty(MessagesOf(Sub() ClickOn(main.Button6)))
+        Assert.Equal({"Le rouge maison", "Le petit chat"}, Texts(Path.Combine(folder, "fr_first.pptx")))
+    End Sub
+
+    <Fact>
     Public Sub ImproveWritesTheEditedTranslation()
         Dim folder = NewFolder()
         Dim main = Started()

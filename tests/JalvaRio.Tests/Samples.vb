@@ -12,17 +12,24 @@ Friend Module Samples
     ''' and a group of two shapes.
     ''' </summary>
     Friend Function Pptx(ByVal folder As String, Optional ByVal name As String = "slides.pptx") As String
-        Dim slide = <p:sld><p:cSld><p:spTree><p:nvGrpSpPr/><p:grpSpPr/>
-                        <%= Shape(<p:cNvSpPr/>, <p:nvPr><p:ph type="title"/></p:nvPr>, "Good morning") %>
-                        <%= Shape(<p:cNvSpPr txBox="1"/>, <p:nvPr/>, "The red house", "", "The big cat") %>
+        Return OneSlide(Path.Combine(folder, name), Shape(<p:cNvSpPr/>, <p:nvPr><p:ph type="title"/></p:nvPr>, "Good morning"),
+                        TextBox("The red house", "", "The big cat"),
                         <p:graphicFrame><p:nvGraphicFramePr/><a:graphic><a:graphicData><a:tbl><a:tblGrid><a:gridCol/><a:gridCol/></a:tblGrid>
                             <%= From row In {({"title", "price"}), ({"book", "small"})} Select <a:tr><%= From c In row Select <a:tc><a:txBody><a:bodyPr/><a:p><a:r><a:t><%= c %></a:t></a:r></a:p></a:txBody></a:tc> %></a:tr> %>
-                        </a:tbl></a:graphicData></a:graphic></p:graphicFrame>
-                        <p:grpSp><p:nvGrpSpPr/><p:grpSpPr/><%= Shape(<p:cNvSpPr/>, <p:nvPr/>, "hello world") %><%= Shape(<p:cNvSpPr/>, <p:nvPr/>, "white dog") %></p:grpSp>
-                    </p:spTree></p:cSld></p:sld>
-        Return Package(Path.Combine(folder, name), "ppt/presentation.xml",
+                        </a:tbl></a:graphicData></a:graphic></p:graphicFrame>,
+                        <p:grpSp><p:nvGrpSpPr/><p:grpSpPr/><%= Shape(<p:cNvSpPr/>, <p:nvPr/>, "hello world") %><%= Shape(<p:cNvSpPr/>, <p:nvPr/>, "white dog") %></p:grpSp>)
+    End Function
+
+    Friend Function TextBox(ByVal ParamArray paragraphs As String()) As XElement
+        Return Shape(<p:cNvSpPr txBox="1"/>, <p:nvPr/>, paragraphs)
+    End Function
+
+    ''' <summary>A presentation of one slide holding the given shapes.</summary>
+    Friend Function OneSlide(ByVal file As String, ByVal ParamArray shapes As XElement()) As String
+        Return Package(file, "ppt/presentation.xml",
                        <p:presentation><p:sldIdLst><p:sldId id="256" r:id="rId1"/></p:sldIdLst></p:presentation>,
-                       "ppt/_rels/presentation.xml.rels", Relations("slides/slide1.xml"), "ppt/slides/slide1.xml", slide)
+                       "ppt/_rels/presentation.xml.rels", Relations("slides/slide1.xml"), "ppt/slides/slide1.xml",
+                       <p:sld><p:cSld><p:spTree><p:nvGrpSpPr/><p:grpSpPr/><%= shapes %></p:spTree></p:cSld></p:sld>)
     End Function
 
     ''' <summary>Two paragraphs: "Good morning " and a bold "world", then one plain run.</summary>
