@@ -455,7 +455,9 @@ Do_Manage_Exception:
                     System.Threading.Thread.Sleep(100)
                     While j <= NbShapes
                         pptApp.ActivePresentation.Slides(i).Shapes(j).Select()
-                        If PPTPara = "" And TmpNewText = "" Then
+                        ' The first shape of a block after the first (m is 1 again) starts its text
+                        ' with no separator: the join below puts one between the blocks.
+                        If PPTPara = "" And (TmpNewText = "" Or m = 1) Then
                             PPTPara = TranslateShape(pptApp.ActivePresentation.Slides(i).Shapes(j))
                             ' A shape that yields no text before any text has been gathered takes
                             ' no slot, because the next shape starts the text again with no

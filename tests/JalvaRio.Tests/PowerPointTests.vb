@@ -26,6 +26,15 @@ Public Class PowerPointTests
     End Sub
 
     <Fact>
+    Public Sub ShapesAfterAFullBlockKeepTheirTranslations()
+        Dim folder = NewFolder()
+        Started()
+        Dim shapes = Enumerable.Repeat("the cat", 399).Concat({"white dog", "red house"}).Select(Function(t) TextBox(t)).ToArray()
+        Assert.Empty(Translate(OneSlide(Path.Combine(folder, "many.pptx"), shapes)))
+        Assert.Equal({"le chat", "blanc chien", "rouge maison"}, Texts(Path.Combine(folder, "fr_many.pptx")).Skip(398))
+    End Sub
+
+    <Fact>
     Public Sub ImproveWritesTheEditedTranslation()
         Dim folder = NewFolder()
         Dim main = Started()
