@@ -326,7 +326,8 @@ Jump2lWord:
             End If
             ' i counts from 1 while myStrings starts at 0.
             Outstring1 = ExtractDisplayed(myStrings(i - 1), MyStart, MyStop)
-            If outstring = "" Then
+            ' The first run of a batch (ni is 1) takes no separator, even when its text is empty.
+            If ni = 1 Then
                 outstring = Outstring1
             Else
                 ' This separator must come back intact from the service, because the Split below
@@ -356,7 +357,7 @@ Jump2lWord:
             i += 1
             ni += 1
         Loop
-        If outstring <> "" Then
+        If ni > 1 Then
             WaitBoxMessage("Translation......")
             Try
                 If AddString = "" Then

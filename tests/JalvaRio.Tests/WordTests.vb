@@ -10,6 +10,20 @@ Public Class WordTests
     End Sub
 
     <Fact>
+    Public Sub RunsWithNoDisplayedTextFirstInABatchKeepTheirPlace()
+        Dim folder = NewFolder()
+        Started()
+        Dim source = Package(Path.Combine(folder, "dash.docx"), "word/document.xml",
+                             <w:document><w:body><w:p>
+                                 <w:r><w:t>–</w:t></w:r><w:r><w:t>Good morning</w:t></w:r><w:r><w:t>world</w:t></w:r>
+                                 <%= From t In Enumerable.Repeat("cat", 397).Concat({"–"}) Select <w:r><w:t><%= t %></w:t></w:r> %>
+                             </w:p></w:body></w:document>)
+        Assert.Empty(Translate(source))
+        Assert.Equal({"Bon matin", "monde"}, Texts(Path.Combine(folder, "fr_dash.docx")).Skip(1).Take(2))
+        Assert.Equal({"dash.docx OK"}, Log())
+    End Sub
+
+    <Fact>
     Public Sub ImproveWritesTheEditedTranslation()
         Dim folder = NewFolder()
         Dim main = Started()
