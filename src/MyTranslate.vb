@@ -136,7 +136,7 @@ Module MyTranslate
             ElseIf buf = " " Then
                 '--- Si c'est un espace, remplacer par +
                 ret = ret & "+"
-            ElseIf code = 145 Then
+            ElseIf code = 145 Or code = 146 Then
                 '--- Si c'est une apostrophe, remplacer par %27
                 ret = ret & "%27"
             ElseIf code = 171 Or code = 187 Then

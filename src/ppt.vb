@@ -607,6 +607,13 @@ Do_Manage_Exception:
 this_file:
         Result = "KO"
 cancel_file:
+        ' A run stopped after the open leaves the presentation open in the kept instance.
+        If pptPresentation IsNot Nothing Then
+            Try
+                pptPresentation.Close()
+            Catch Ex
+            End Try
+        End If
         pptPresentation = Nothing
 end_file:
         If InitForm.GCancel And InitForm.GInteractiveMode Then
