@@ -502,7 +502,9 @@ Do_Manage_Exception:
 
                 End While 'end while each slide
                 ' TRADUCTION
-                If PPTPara <> "" Then
+                ' A last block after the first is sent even when its only shape gives no text,
+                ' so that shape keeps its slot.
+                If PPTPara <> "" Or (m > 1 And TmpNewText <> "") Then
                     WaitBoxMessage("Translation......")
                     If TmpNewText = "" Then
                         TmpNewText = GoogleTranslation(PPTPara, FromLanguage, ToLanguage)

@@ -29,9 +29,12 @@ Public Class PowerPointTests
     Public Sub ShapesAfterAFullBlockKeepTheirTranslations()
         Dim folder = NewFolder()
         Started()
-        Dim shapes = Enumerable.Repeat("the cat", 399).Concat({"white dog", "red house"}).Select(Function(t) TextBox(t)).ToArray()
+        ' Blocks of 399 shapes: the third holds only an empty text box.
+        Dim shapes = Enumerable.Range(1, 798).Select(Function(n) "cat " & n).Concat({""}).Select(Function(t) TextBox(t)).ToArray()
         Assert.Empty(Translate(OneSlide(Path.Combine(folder, "many.pptx"), shapes)))
-        Assert.Equal({"le chat", "blanc chien", "rouge maison"}, Texts(Path.Combine(folder, "fr_many.pptx")).Skip(398))
+        Assert.Equal(Enumerable.Range(1, 798).Select(Function(n) {"cat " & n, "chat " & n}), Grid())
+        Assert.Equal(Enumerable.Range(1, 798).Select(Function(n) "chat " & n), Texts(Path.Combine(folder, "fr_many.pptx")))
+        Assert.Equal({"many.pptx OK"}, Log())
     End Sub
 
     <Fact>
