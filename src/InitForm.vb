@@ -23,7 +23,7 @@ Public Class InitForm
     ' second quit is still tried and the form still closes. PowerPoint runs as one instance, shared
     ' with the user's own presentations, so it is quit only when none is open.
     On Error Resume Next
-    word.pptxmlApp.quit()
+    word.wordApp.quit()
     If ppt.pptApp.Presentations.Count = 0 Then ppt.pptApp.quit()
   End Sub
 

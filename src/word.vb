@@ -11,7 +11,7 @@ Module word
     ''' Late-bound Word instance. It is kept at module level so later calls reuse it, and it is only
     ''' recreated when it is Nothing.
     ''' </summary>
-    Public pptxmlApp
+    Public wordApp
     ''' <summary>
     ''' Both arrays have indices 0..15000, so at most 15001 text runs per document.
     ''' </summary>
@@ -182,16 +182,16 @@ Module word
         Dim myTranslation As String
         Dim i, Nbi, NbString As Integer
         Dim AddString, outstring, ErrMsg As String
-        Dim Outstring1 As String
+        Dim runText As String
         Dim MyFrom As String
         Dim MyTo As String
         Dim tmpfile As String
         Dim MyFile As String
-        Dim MyFile1 As String
+        Dim MyFileTo As String
         Dim translatedFile As String
         Dim NbError As Integer = 0
-        Dim pptxmlWorkbooks
-        Const mxlApp = "Word.Application"
+        Dim wordDocument
+        Const wordProgId = "Word.Application"
 
         ErrMsg = "OK"
 
@@ -209,24 +209,24 @@ Module word
 
         ' Output name is the target language, an underscore, then the original file name, in the
         ' original's folder.
-        MyFile1 = GetPathFromPath(MyFile) & MyTo & "_" & GetFileNameFromPath(MyFile)
+        MyFileTo = GetPathFromPath(MyFile) & MyTo & "_" & GetFileNameFromPath(MyFile)
 
-Jump2lWord:
+JumpOpen:
 
-        If IsNothing(pptxmlApp) Then
+        If IsNothing(wordApp) Then
             Try
-                pptxmlApp = CreateObject(mxlApp)
+                wordApp = CreateObject(wordProgId)
             Catch ex As Exception
-                GoTo Exit3
+                GoTo JumpKO
             End Try
         End If
 
         Try
             If FileExists(MyFile) = False Then
                 myWarningMsgBox("File '" & MyFile & "' Not Found")
-                GoTo Exit3
+                GoTo JumpKO
             Else
-                pptxmlWorkbooks = pptxmlApp.Documents.Open(MyFile)
+                wordDocument = wordApp.Documents.Open(MyFile)
             End If
 
         Catch err As Exception
@@ -234,24 +234,24 @@ Jump2lWord:
             ' failure is reported.
             If NbError = 1 Then
                 myBugMsgBox(err.Message)
-                GoTo Exit3
+                GoTo JumpKO
             Else
                 NbError += 1
-                pptxmlApp = Nothing
-                GoTo Jump2lWord
+                wordApp = Nothing
+                GoTo JumpOpen
             End If
         End Try
 
         Try
 
             ' Hidden and without alerts, so SaveAs cannot stop on a dialog.
-            pptxmlApp.Visible = False
-            pptxmlApp.DisplayAlerts = False
+            wordApp.Visible = False
+            wordApp.DisplayAlerts = False
             ' 11 saves as wdFormatXML and 12 as wdFormatFlatXML. Any other version falls through
             ' without saving tmpfile.
             Select Case InitForm.GOfficeVersion
                 Case 11
-                    With pptxmlApp.ActiveDocument
+                    With wordApp.ActiveDocument
                         ' Keeps the full WordprocessingML markup instead of only custom XML data;
                         ' the w:t runs are needed.
                         .XMLSaveDataOnly = False
@@ -261,7 +261,7 @@ Jump2lWord:
                         .XMLShowAdvancedErrors = False
                         .XMLSchemaReferences.HideValidationErrors = False
                     End With
-                    pptxmlApp.ActiveDocument.SaveAs(FileName:=tmpfile, FileFormat:=11, _
+                    wordApp.ActiveDocument.SaveAs(FileName:=tmpfile, FileFormat:=11, _
                                                         LockComments:=False, _
                                                         Password:="", _
                                                         AddToRecentFiles:=True, _
@@ -272,7 +272,7 @@ Jump2lWord:
 
                 Case 12
 
-                    pptxmlApp.ActiveDocument.SaveAs(FileName:=tmpfile, FileFormat:=19, _
+                    wordApp.ActiveDocument.SaveAs(FileName:=tmpfile, FileFormat:=19, _
                                  LockComments:=False, _
                                  Password:="", _
                                  AddToRecentFiles:=True, _
@@ -284,13 +284,13 @@ Jump2lWord:
             End Select
 
             ' The source document is closed unchanged.
-            pptxmlApp.ActiveDocument.Close(SaveChanges:=False)
-            pptxmlWorkbooks = Nothing
+            wordApp.ActiveDocument.Close(SaveChanges:=False)
+            wordDocument = Nothing
 
 
         Catch ex As Exception
             myBugMsgBox(ex.Message)
-            GoTo Exit3
+            GoTo JumpKO
         End Try
 
         'Récupère les textes
@@ -298,7 +298,7 @@ Jump2lWord:
             NbString = myGetXmlStrings(tmpfile)
         Catch ex As Exception
             myBugMsgBox(ex.Message)
-            GoTo Exit3
+            GoTo JumpKO
         End Try
 
         'Si amélioration, récupère les textes traduits
@@ -322,17 +322,17 @@ Jump2lWord:
             System.Windows.Forms.Application.DoEvents()
             If InitForm.GCancel Then
                 ErrMsg = "CANCELED"
-                GoTo JumpLcancel
+                GoTo JumpCancel
             End If
             ' i counts from 1 while myStrings starts at 0.
-            Outstring1 = ExtractDisplayed(myStrings(i - 1), MyStart, MyStop)
+            runText = ExtractDisplayed(myStrings(i - 1), MyStart, MyStop)
             ' The first run of a batch (ni is 1) takes no separator, even when its text is empty.
             If ni = 1 Then
-                outstring = Outstring1
+                outstring = runText
             Else
                 ' This separator must come back intact from the service, because the Split below
                 ' relies on it to recover one entry per run.
-                outstring = outstring & vbCrLf & "____" & vbCrLf & Outstring1
+                outstring = outstring & vbCrLf & "____" & vbCrLf & runText
                 If ni >= Nbi Then
                     WaitBoxMessage("Translation......")
                     Try
@@ -343,7 +343,7 @@ Jump2lWord:
                             AddString = AddString & vbCrLf & "____" & vbCrLf & myTranslation
                         End If
                     Catch ex As Exception
-                        GoTo Exit3
+                        GoTo JumpKO
                     End Try
                     outstring = ""
                     ni = 0
@@ -368,7 +368,7 @@ Jump2lWord:
                 End If
             Catch ex As Exception
                 myBugMsgBox(ex.Message)
-                GoTo Exit3
+                GoTo JumpKO
             End Try
         End If
 
@@ -386,11 +386,11 @@ JumpWrite:
 
         Try
             mySetXmlStrings(tmpfile, translatedFile)
-            pptxmlWorkbooks = pptxmlApp.Documents.Open(translatedFile)
+            wordDocument = wordApp.Documents.Open(translatedFile)
 
             Select Case InitForm.GOfficeVersion
                 Case 11
-                    pptxmlApp.ActiveDocument.SaveAs(FileName:=MyFile1, FileFormat:=0, _
+                    wordApp.ActiveDocument.SaveAs(FileName:=MyFileTo, FileFormat:=0, _
                                                         LockComments:=False, _
                                                         Password:="", _
                                                         AddToRecentFiles:=True, _
@@ -401,7 +401,7 @@ JumpWrite:
 
 
                 Case 12
-                    pptxmlApp.ActiveDocument.SaveAs(FileName:=MyFile1, FileFormat:=12, _
+                    wordApp.ActiveDocument.SaveAs(FileName:=MyFileTo, FileFormat:=12, _
                                                 LockComments:=False, _
                                                 Password:="", _
                                                 AddToRecentFiles:=True, _
@@ -413,8 +413,8 @@ JumpWrite:
 
             End Select
 
-            pptxmlApp.ActiveDocument.Close(SaveChanges:=False)
-            pptxmlWorkbooks = Nothing
+            wordApp.ActiveDocument.Close(SaveChanges:=False)
+            wordDocument = Nothing
 
             ' Only the translated intermediate XML is deleted; tmpfile stays in the temp folder.
             Kill(translatedFile)
@@ -422,24 +422,24 @@ JumpWrite:
         Catch ex As Exception
 
             myBugMsgBox(ex.Message)
-            GoTo Exit3
+            GoTo JumpKO
         End Try
 
         GoTo JumpFin
 
-Exit3:
+JumpKO:
         ErrMsg = "KO"
 
 ' A cancel jumps here directly, so ErrMsg stays "CANCELED" rather than becoming "KO".
-JumpLcancel:
-        If pptxmlApp IsNot Nothing Then
+JumpCancel:
+        If wordApp IsNot Nothing Then
             Try
-                pptxmlApp.ActiveDocument.Close(SaveChanges:=False)
+                wordApp.ActiveDocument.Close(SaveChanges:=False)
 
             Catch ex As Exception
             End Try
         End If
-        pptxmlWorkbooks = Nothing
+        wordDocument = Nothing
 
 JumpFin:
 
