@@ -14,9 +14,7 @@ Module ppt
     ''' Returns its argument unchanged.
     ''' </summary>
     Function ReplacePptCar(ByVal MaChaine As String) As String
-        Dim Results As String
-        Results = MaChaine
-        Return Results
+        Return MaChaine
     End Function
 
     ' collect the text of a shape
@@ -37,7 +35,6 @@ Module ppt
         Dim Cell As Object
         Dim nb_paragraphs As Integer
         Dim col_index As Integer
-        Dim AllText As String = ""
         Dim MyShapeType As Integer
         Dim TempText As String
 
@@ -130,14 +127,11 @@ Module ppt
 
         End Select
 
-        AllText = TempText
-        Return AllText
+        Return TempText
     End Function
 
     ' write the translated text back into a shape
     Sub InsertTranslate(ByVal MyShape As Object, ByVal tString As Array, ByRef k As Integer)
-        Dim q = New String(1) {}
-
         Dim t As Integer
         Dim r As Integer
         Dim c As Integer
@@ -188,7 +182,7 @@ Module ppt
                         While nb_paragraphs > 0
                             NewText = MyShape.TextFrame.TextRange.Paragraphs(nb_paragraphs, 1).Text
                             ' Keep just first part for template translation 
-                            c = InStr(NewText, vbCrLf) 'TRAITEMENT (PB2)
+                            c = InStr(NewText, vbCrLf)
                             If c > 0 Then
                                 NewText = Mid(NewText, 1, c - 1)
                             End If
@@ -200,14 +194,13 @@ Module ppt
                                 Second = Mid(Second, 1, c - 1)
                             End If
                             If Not InitForm.GImprovement Then
-                                Dim tmpsdt = New String(1) {}
-                                tmpsdt(0) = First
-                                tmpsdt(1) = Second
-                                q = tmpsdt
+                                Dim rowdata = New String(1) {}
+                                rowdata(0) = First
+                                rowdata(1) = Second
                                 ' The first paragraph handled, which is the last one of the shape,
                                 ' appends at the end.
                                 If t = nb_paragraphs Then
-                                    InitForm.DataGridView1.Rows.Add(q)
+                                    InitForm.DataGridView1.Rows.Add(rowdata)
                                     ' Empty pairs are still added, only hidden, so in improve mode
                                     ' grid row i still matches slot i of Tab.
                                     If Second = "" And First = "" Then
@@ -217,7 +210,7 @@ Module ppt
                                     ' The grid held r rows before this shape, so each earlier paragraph
                                     ' is inserted at row r, ahead of the later ones added before it,
                                     ' and the rows read in paragraph order.
-                                    InitForm.DataGridView1.Rows.Insert(r, q)
+                                    InitForm.DataGridView1.Rows.Insert(r, rowdata)
                                     If Second = "" And First = "" Then
                                         InitForm.DataGridView1.Rows(r).Visible = False
                                     End If
@@ -226,7 +219,7 @@ Module ppt
                             End If
                             ' An empty paragraph is left untouched.
                             If Not NewText = "" Then
-                                MyShape.TextFrame.TextRange.Paragraphs(nb_paragraphs, 1).Replace(First, Second) 'TRAITEMENT (PB2)
+                                MyShape.TextFrame.TextRange.Paragraphs(nb_paragraphs, 1).Replace(First, Second)
                             End If
                             nb_paragraphs -= 1
                         End While
@@ -235,12 +228,11 @@ Module ppt
                     Else
 
                         If Not InitForm.GImprovement Then
-                            Dim tmpsdt = New String(1) {}
-                            tmpsdt(0) = MyShape.TextFrame.TextRange.Text 'TRAITEMENT PB!
-                            tmpsdt(1) = tString(k) 'TRAITEMENT PB2
+                            Dim rowdata = New String(1) {}
+                            rowdata(0) = MyShape.TextFrame.TextRange.Text
+                            rowdata(1) = tString(k)
 
-                            q = tmpsdt
-                            InitForm.DataGridView1.Rows.Add(q)
+                            InitForm.DataGridView1.Rows.Add(rowdata)
                             If tString(k) = "" And MyShape.TextFrame.TextRange.Text = "" Then
                                 InitForm.DataGridView1.Rows(InitForm.DataGridView1.Rows.Count - 1).Visible = False
                             End If
@@ -266,11 +258,10 @@ Module ppt
             Case MsoShapeType.msoTextEffect ' TEXTART
 
                 If Not InitForm.GImprovement Then
-                    Dim tmpsdt = New String(1) {}
-                    tmpsdt(0) = MyShape.TextEffect.Text 'TRAITEMENT PB!
-                    tmpsdt(1) = tString(k) 'TRAITEMENT PB2
-                    q = tmpsdt
-                    InitForm.DataGridView1.Rows.Add(q)
+                    Dim rowdata = New String(1) {}
+                    rowdata(0) = MyShape.TextEffect.Text
+                    rowdata(1) = tString(k)
+                    InitForm.DataGridView1.Rows.Add(rowdata)
                     If tString(k) = "" And MyShape.TextEffect.Text = "" Then
                         InitForm.DataGridView1.Rows(InitForm.DataGridView1.Rows.Count - 1).Visible = False
                     End If
@@ -344,7 +335,7 @@ Module ppt
         Dim NbShapes As Integer
         Dim i As Integer ' current slide
         Dim j As Integer ' current shape
-        Dim Result As String 'TRAITEMENT PB!
+        Dim Result As String
         Dim Ex As Exception
         Dim MyWordCount As Integer
         Dim Item As ListViewItem
@@ -546,7 +537,7 @@ Do_Manage_Exception:
 
 
             k = 1 ' number of slide
-            GridCount = 0 'TRAITEMENT PB!
+            GridCount = 0
             NbSlides = pptApp.ActivePresentation.Slides.Count ' récupère le nombre de slides
 
             If InitForm.DEMO_VERSION = 1 Then NbSlides = Min(1, NbSlides) 'V6.4.2
