@@ -8,7 +8,7 @@ Public Class InitForm
   Public GSearch As Integer
   Public GFunction As Boolean = False
   Public GOfficeVersion As Integer
-  Public GNbBlancs As String
+  Public GNbBlancs As Integer
   Public GTempDir As String
 
   'Test si le Logiciel est en mode démo

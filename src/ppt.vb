@@ -366,7 +366,7 @@ Do_Manage_Exception:
         Try
             If IsNothing(pptApp) Then
                 pptApp = CreateObject("Powerpoint.Application")
-                pptApp.Visible = -1
+                pptApp.Visible = MsoTriState.msoTrue
             End If
 
         Catch Ex
