@@ -247,10 +247,8 @@ open_err:
     Dim MyTypeDoc As String
     Dim MyObj As Object
     Dim MyFileName As String
-    Dim MyTargetExt As String
     On Error GoTo open_err
     'Lecture du paramétrage de file à ouvrir
-    MyTargetExt = ListBoxTo.SelectedItem
     MyFileName = TextBox1.Text
     If Len(MyFileName) < 5 Then
       myWarningMsgBox("No File to open !!")

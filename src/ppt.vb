@@ -20,20 +20,15 @@ Module ppt
     ' collect the text of a shape
     Function TranslateShape(ByVal MyShape As Object) As String
         Dim DebutPos As Integer = 0
-        Dim MyText As String
         Dim FinPos As Integer = 0
         Dim t As Integer
-        Dim r As Integer
         Dim c As Integer
         Dim VRange As Object
         Dim MyString As String
-        Dim myCol As Object
-        Dim MyRow As Object
         Dim NbCol As Integer
         Dim NbRow As Integer
         Dim i As Integer
         Dim Cell As Object
-        Dim nb_paragraphs As Integer
         Dim col_index As Integer
         Dim MyShapeType As Integer
         Dim TempText As String
@@ -140,17 +135,9 @@ Module ppt
         Dim First As String
         Dim Second As String
         Dim i As Integer
-        Dim Cell As Object
-        Dim ColObj As Object
         Dim nb_paragraphs As Integer
         Dim MyParagraphs As Object
-        Dim j As Integer
         Dim NewText As String
-        Dim MyIndex As Integer
-        Dim LineCount As Integer
-        Dim GridCount As Integer
-        Dim MyCalcRange As Object
-        Dim sh As Object
         Dim MyShapeType As Integer
         Dim NbRow As Integer
         Dim NbCol As Integer
@@ -295,7 +282,6 @@ Module ppt
                 Dim NbShapes As Integer
                 NbShapes = MyShape.GroupItems.Count
                 t = 1
-                Dim TempText As String = ""
                 While t <= NbShapes
                     InsertTranslate(MyShape.GroupItems.Item(t), tString, k)
                     t += 1
@@ -316,34 +302,25 @@ Module ppt
     Sub MyPptTranslation(Optional ByVal Improve As Boolean = False)
         Dim c_bloc_size As Integer = 400
         Dim MyFileName As String
-        Dim Second As String
-        Dim First As String
         Dim PPTPara As String
         Dim TmpNewText As String
-        Dim LogText As String
 
         Dim k As Integer
         Dim m As Integer
-        Dim MyTextBloc As String
-        Dim LineCount As Integer
         Dim GridCount As Integer
         ' In improve mode this holds the grid's column 1, so at most 10001 rows fit. Otherwise it
         ' is replaced by the result of Split.
         Dim Tab(10000) As String
-        Dim tString As Array
         Dim NbSlides As Integer
         Dim NbShapes As Integer
         Dim i As Integer ' current slide
         Dim j As Integer ' current shape
         Dim Result As String
         Dim Ex As Exception
-        Dim MyWordCount As Integer
         Dim Item As ListViewItem
 
         Dim pptPresentations As Object
         Dim pptPresentation As Object
-        Dim pptFileName As String
-        Dim FndCancel As Boolean
 
         Dim FromLanguage As String
         Dim ToLanguage As String
@@ -358,8 +335,6 @@ Module ppt
             myWarningMsgBox("Select different languages")
             Exit Sub
         End If
-
-        FndCancel = False ' boucle d'ouverture de l'objet ppt
 
 Do_Manage_Exception:
 
