@@ -31,8 +31,8 @@ Public Class InitForm
   Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
    Handles Me.Load
     Dim n As Integer
-    Dim mesLangues() As String = (New String(200) {})
-    Dim mesLangages() As String = (New String(200) {})
+    Dim mesLangues() As String
+    Dim mesLangages() As String
 
     n = 0
     mesLangues = Split(My.Settings.biletters, ";")

@@ -107,7 +107,7 @@ Module MyTranslate
         ' "".
         If Right(sPath, 1) = "x" Then Valeur = ".ppt"
 
-        Return (Valeur)
+        Return Valeur
     End Function
 
     Public Function UrlEncode(stTexte As String) As String

@@ -39,7 +39,7 @@ Module TranslateDir
 
             ' The counting pass runs first so the progress divisor below is never zero.
             If NbFiletoTranslate = 0 Then
-                LibCommon.myInfoMsgBox(("No file to Translate in this Directory"))
+                LibCommon.myInfoMsgBox("No file to Translate in this Directory")
             Else
                 'Init the progressBar
                 InitForm.ProgressBar4.Visible = True
@@ -79,7 +79,7 @@ Module TranslateDir
                 InitForm.Label7.Visible = False
             End If
         Else
-            LibCommon.myWarningMsgBox(("Invalid Directory"))
+            LibCommon.myWarningMsgBox("Invalid Directory")
         End If
     End Sub
 
@@ -101,7 +101,7 @@ Module TranslateDir
         Else
             ' Takes the last three characters, lowercased. For example, "a.pptx" gives "ptx" and
             ' "a.docx" gives "ocx".
-            fileExtension = (LCase(Mid(FileToTranslate, Len(FileToTranslate) - 2, 3)))
+            fileExtension = LCase(Mid(FileToTranslate, Len(FileToTranslate) - 2, 3))
             Select Case fileExtension
                 Case "doc", "ocx" 'Word 2007
                     If InitForm.DEMO_VERSION = 1 Then
