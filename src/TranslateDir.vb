@@ -6,7 +6,7 @@ Module TranslateDir
         Dim Sourcedir As System.IO.DirectoryInfo = New IO.DirectoryInfo(Replace(DirToTranslate, "\", "/"))
         Dim filesDir() As System.IO.FileInfo
         Dim file As System.IO.FileInfo
-        Dim FileToTranslate As String
+        Dim TranslatedPrefix As String
         Dim NbFiletoTranslate As Integer = 0
         Dim NbFileTranslate As Integer = 0
         GTranslateDirNbOK = 0 'init
@@ -17,7 +17,7 @@ Module TranslateDir
         ' "*.ppt" but Mono does not.
         entries = Split("*.doc*;*.ppt*", ";")
 
-        FileToTranslate = InitForm.ListBoxTo.SelectedItem & "_"
+        TranslatedPrefix = InitForm.ListBoxTo.SelectedItem & "_"
         'Search file count
         InitForm.ListLog.Items.Clear()
         If Sourcedir.Exists Then
@@ -30,7 +30,7 @@ Module TranslateDir
                         ' A name starting with the selected target plus "_" counts as already
                         ' translated and is skipped. Only the first three characters are compared,
                         ' so this matches only a two-character selection.
-                        If FileToTranslate <> Mid(file.Name, 1, 3) Then
+                        If TranslatedPrefix <> Mid(file.Name, 1, 3) Then
                             NbFiletoTranslate = NbFiletoTranslate + 1
                         End If
                     Next
@@ -53,7 +53,7 @@ Module TranslateDir
                         'Nothing to do
                     Else
                         For Each file In filesDir
-                            If FileToTranslate = Mid(file.Name, 1, 3) Then
+                            If TranslatedPrefix = Mid(file.Name, 1, 3) Then
                                 'Nothing to do
                             Else
                                 ' Passing False means a non-document entry can never start a
