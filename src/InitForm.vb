@@ -17,7 +17,7 @@ Public Class InitForm
   Public Const BOUCHON_VERSION As Integer = 0
   Public GInteractiveMode As Boolean = True
 
-  Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) _
+  Private Sub InitForm_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) _
    Handles Me.FormClosing
     ' Keeps going if either Office application was never started or has already quit, so the
     ' second quit is still tried and the form still closes. PowerPoint runs as one instance, shared
@@ -28,7 +28,7 @@ Public Class InitForm
   End Sub
 
   ' Initialisation de la forme
-  Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
+  Private Sub InitForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
    Handles Me.Load
     Dim n As Integer
     Dim mesLangues() As String
@@ -134,7 +134,7 @@ Public Class InitForm
     Dim MyTypeDoc As String
     Dim MyObj As Object
     Dim MyFileName As String
-    Dim MyTargetExt As String
+    Dim MyTargetLanguage As String
     Dim MyFileNameTo As String
 
     ' Any Office automation failure below is reported through myBugMsgBox instead of being raised.
@@ -142,14 +142,14 @@ Public Class InitForm
 
     GInteractiveMode = True
     'Lecture du paramétrage de file à ouvrir
-    MyTargetExt = ListBoxTo.SelectedItem
+    MyTargetLanguage = ListBoxTo.SelectedItem
     MyFileName = TextBox1.Text
     If GOfficeVersion = 11 Then 'v2003
       ' The translated file sits beside the source and is named with the target code, "_" and the
       ' source name; Office 2003 also adds the Get2007Complement suffix.
-      MyFileNameTo = MyTranslate.GetPathFromPath(MyFileName) & MyTargetExt & "_" & MyTranslate.GetFileNameFromPath(MyFileName) & MyTranslate.Get2007Complement(MyFileName)
+      MyFileNameTo = MyTranslate.GetPathFromPath(MyFileName) & MyTargetLanguage & "_" & MyTranslate.GetFileNameFromPath(MyFileName) & MyTranslate.Get2007Complement(MyFileName)
     Else 'v2007
-      MyFileNameTo = MyTranslate.GetPathFromPath(MyFileName) & MyTargetExt & "_" & MyTranslate.GetFileNameFromPath(MyFileName)
+      MyFileNameTo = MyTranslate.GetPathFromPath(MyFileName) & MyTargetLanguage & "_" & MyTranslate.GetFileNameFromPath(MyFileName)
     End If
 
     ' Five characters is the shortest name that can hold one character, a dot and a three-letter
