@@ -205,11 +205,11 @@ Module MyTranslate
     ''' tabs.
     ''' </summary>
     Public Function InsertBlanc(ByVal FromString As String, ByVal ToString As String) As String
-        Dim chaine As Integer = 0
+        Dim ichar As Integer = 0
         Dim teschar As String
         Dim posdebut As Integer
-        Dim posFullLen As Integer
-        posFullLen = 0
+        Dim posfin As Integer
+        posfin = 0
         teschar = Mid(FromString, posdebut + 1, 1)
         While posdebut < Len(FromString) And teschar = " "
             teschar = Mid(FromString, posdebut + 1, 1)
@@ -220,27 +220,27 @@ Module MyTranslate
         ' If FromString is all spaces, only the leading count is kept, so the spaces are not
         ' counted twice.
         If posdebut <> Len(FromString) Then
-            chaine = Len(FromString)
+            ichar = Len(FromString)
 
-            While chaine > 0
-                teschar = Mid(FromString, chaine, 1)
+            While ichar > 0
+                teschar = Mid(FromString, ichar, 1)
                 If teschar <> " " Then Exit While
-                chaine = chaine - 1
-                posFullLen = posFullLen + 1
+                ichar = ichar - 1
+                posfin = posfin + 1
             End While
         End If
 
         InsertBlanc = ""
-        chaine = 0
-        While chaine < posdebut
+        ichar = 0
+        While ichar < posdebut
             InsertBlanc = InsertBlanc & " "
-            chaine = chaine + 1
+            ichar = ichar + 1
         End While
         InsertBlanc = InsertBlanc & Trim(ToString)
-        chaine = 0
-        While chaine < posFullLen
+        ichar = 0
+        While ichar < posfin
             InsertBlanc = InsertBlanc & " "
-            chaine = chaine + 1
+            ichar = ichar + 1
         End While
     End Function
 
