@@ -11,8 +11,7 @@ Public NotInheritable Class AboutBox1
                 title = "Demo: " & title
             End If
         Else
-            ' This drops everything after the last dot, so an assembly name "JalvaRio" would
-            ' show as "Doc".
+            ' The assembly name, less whatever follows its last dot as for a file's extension.
             title = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
         End If
         Me.Text = String.Format("À propos de {0}", title)
